@@ -32,6 +32,16 @@ Public Class Form3
     Private rectM As Rectangle
     Private rectS As Rectangle
 
+    '在各自的座標上畫出L、M、S的裁切框
+    Private Sub PictureBox1_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
+        rectL = New Rectangle(PLx, PLy, 240, 240)
+        rectM = New Rectangle(PMx, PMy, 96, 120)
+        rectS = New Rectangle(PSx, PSy, 96, 96)
+        e.Graphics.DrawRectangle(Apen, rectL)
+        e.Graphics.DrawRectangle(Bpen, rectM)
+        e.Graphics.DrawRectangle(Cpen, rectS)
+    End Sub
+
     Private Sub PictureBox1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox1.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Left Then '只有按下滑鼠左鍵才動作
             '按下滑鼠時，如果按在圖形范圍內，就執行拖曳
@@ -151,7 +161,7 @@ Public Class Form3
         Dim F_Name2 As String
 
         gg0.DrawImage(Form1.PictureBox1.Image, 0, 0)
-        OriginalFilePath0 = My.Application.Info.DirectoryPath & "\Backup\" & Form1.No.Text '定義指定資料夾名稱
+        OriginalFilePath0 = IO.Path.Combine(My.Application.Info.DirectoryPath, "Backup", Form1.No.Text) '定義指定資料夾名稱
         F_Name0 = OriginalFilePath0 & "_L.bmp" '定義指定檔案名稱 
         ' A backup is written only if none exists for this No, so the first backup is kept and
         ' later saves never overwrite it. The Backup folder must already exist.
@@ -162,7 +172,7 @@ Public Class Form3
         Dim Bmp2 As New Bitmap(96, 120, PixelFormat.Format32bppArgb)
         Dim gg1 As Graphics = Graphics.FromImage(Bmp2)
         gg1.DrawImage(Form1.PictureBox2.Image, 0, 0)
-        OriginalFilePath1 = My.Application.Info.DirectoryPath & "\Backup\" & Form1.No.Text '定義指定資料夾名稱
+        OriginalFilePath1 = IO.Path.Combine(My.Application.Info.DirectoryPath, "Backup", Form1.No.Text) '定義指定資料夾名稱
         F_Name1 = OriginalFilePath1 & "_M.bmp" '定義指定檔案名稱 
         If System.IO.File.Exists(F_Name1) = False Then '判斷指定檔案是否存在。
             Bmp2.Save(F_Name1, System.Drawing.Imaging.ImageFormat.Bmp) '檔案不存在就執行
@@ -171,7 +181,7 @@ Public Class Form3
         Dim Bmp3 As New Bitmap(60, 60, PixelFormat.Format32bppArgb)
         Dim gg2 As Graphics = Graphics.FromImage(Bmp3)
         gg2.DrawImage(Form1.PictureBox3.Image, 0, 0)
-        OriginalFilePath2 = My.Application.Info.DirectoryPath & "\Backup\" & Form1.No.Text '定義指定資料夾名稱
+        OriginalFilePath2 = IO.Path.Combine(My.Application.Info.DirectoryPath, "Backup", Form1.No.Text) '定義指定資料夾名稱
         F_Name2 = OriginalFilePath2 & "_S.bmp" '定義指定檔案名稱 
         If System.IO.File.Exists(F_Name2) = False Then '判斷指定檔案是否存在。
             Bmp3.Save(F_Name2, System.Drawing.Imaging.ImageFormat.Bmp) '檔案不存在就執行
