@@ -15,17 +15,23 @@ Public Class Form3Tests
         Raise(box, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, [to].X, [to].Y, 0))
     End Sub
 
-    'Answers the dialog that opens next: types the text into its edit box and presses its accept button.
-    Private Shared Sub Answer(ByVal text As String)
+    'Answers the dialogs that open next, one text each: types it into the dialog's edit box, if it
+    'has one, and presses its accept button, or else closes it. Returns the dialogs' titles.
+    Private Shared Function Answer(ByVal ParamArray texts As String()) As List(Of String)
+        Dim titles As New List(Of String)
         Dim timer As New Timer With {.Interval = 200}
         AddHandler timer.Tick, Sub()
-                                   timer.Stop()
                                    Dim dialog As Form = Application.OpenForms(Application.OpenForms.Count - 1)
-                                   dialog.Controls.OfType(Of ComboBox).First(Function(box) box.DropDownStyle = ComboBoxStyle.DropDown).Text = text
-                                   CType(dialog.AcceptButton, Button).PerformClick()
+                                   For Each box In dialog.Controls.OfType(Of ComboBox).Where(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+                                       box.Text = texts(titles.Count)
+                                   Next
+                                   titles.Add(dialog.Text)
+                                   If titles.Count = texts.Length Then timer.Stop()
+                                   If dialog.AcceptButton Is Nothing Then dialog.Close() Else CType(dialog.AcceptButton, Button).PerformClick()
                                End Sub
         timer.Start()
-    End Sub
+        Return titles
+    End Function
 
     Private Shared Function Picture(ByVal x As Integer, ByVal y As Integer) As Color
         Return Color.FromArgb(x Mod 256, y Mod 256, x \ 256 * 100 + y \ 256 * 50)
@@ -93,6 +99,21 @@ Public Class Form3Tests
         Assert.Equal(New Size(64, 64), small.Size)
         Assert.Equal(0, small.GetPixel(0, 0).A)
         Assert.Equal(255, small.GetPixel(30, 30).A)
+    End Sub
+
+    <Fact>
+    Public Sub 開啟_APictureWiderThan4000_GivesTheMessageAndStops()
+        Dim file As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".png")
+        Call New Bitmap(4001, 1).Save(file, Imaging.ImageFormat.Png)
+        Dim form3 As FENNERA.Form3 = MyProject.Forms.Form3
+        form3.Show()
+        Dim dialogs As List(Of String) = Answer(file, Nothing)
+        form3.開啟OToolStripButton.PerformClick()
+
+        Assert.Equal(2, dialogs.Count)
+        Assert.Null(form3.PictureBox1.Image)
+        Assert.False(form3.儲存SToolStripButton.Enabled)
+        form3.Close()
     End Sub
 
 End Class
