@@ -5,9 +5,7 @@ Public Class Form1Tests
     <Fact>
     Public Sub 讀取原版頭像_LoadsTheTypedIndexIntoTheThreeBoxes()
         Dim folder As String = NewGame("0")
-        For Each size In {("L", 256), ("M", 128), ("S", 64)}
-            WritePortrait(Path.Combine(folder, "Grp", "KAO_" & size.Item1 & ".n13"), 31927, size.Item2, 2)
-        Next
+        WriteGamePortraits(folder, 2)
         Dim form As FENNERA.Form1 = MyProject.Forms.Form1
         form.Show()
         form.No.Text = "2"

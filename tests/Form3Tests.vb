@@ -48,9 +48,7 @@ Public Class Form3Tests
     <Fact>
     Public Sub 儲存_BacksUpOnceAndPutsTheCropsIntoForm1()
         Dim folder As String = NewGame("0")
-        For Each size In {("L", 256), ("M", 128), ("S", 64)}
-            WritePortrait(Path.Combine(folder, "Grp", "KAO_" & size.Item1 & ".n13"), 31927, size.Item2, 5)
-        Next
+        WriteGamePortraits(folder, 5)
         Dim backup As String = Path.Combine(ProgramFolder, "Backup")
         Directory.CreateDirectory(backup)
         For Each old As String In Directory.GetFiles(backup, "5_*")

@@ -44,6 +44,13 @@ Module Game
         End Using
     End Sub
 
+    ''' <summary>Writes portrait index into the game's three archives, where PK "0" puts them.</summary>
+    Sub WriteGamePortraits(ByVal folder As String, ByVal index As Integer)
+        For Each size In {("L", 256), ("M", 128), ("S", 64)}
+            WritePortrait(Path.Combine(folder, "Grp", "KAO_" & size.Item1 & ".n13"), 31927, size.Item2, index)
+        Next
+    End Sub
+
     Sub AssertPortrait(ByVal image As Image, ByVal n As Integer, ByVal index As Integer)
         Dim bmp As Bitmap = image
         Assert.Equal(New Size(n, n), bmp.Size)
