@@ -98,7 +98,11 @@ Public Class Form3
         ' not add blur.
         Dim BmpCopy As New Bitmap(BMP0)
         Dim BmpMod As New Bitmap(BmpCopy, W0, H0)
+        BmpCopy.Dispose()
+        Dim OldImage As Image = PictureBox1.Image
         PictureBox1.Image = BmpMod
+        ' BMP0 is kept for the next scroll and for 重讀; only a scaled copy is freed.
+        If OldImage IsNot BMP0 Then OldImage.Dispose()
     End Sub
 
     Private Sub HScrollBar1_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles HScrollBar1.ValueChanged
@@ -109,16 +113,19 @@ Public Class Form3
 
     Private Sub 開啟OToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 開啟OToolStripButton.Click
         If OpenFile1.ShowDialog() = Windows.Forms.DialogResult.OK Then
-            bmp = New Bitmap(Image.FromFile(OpenFile1.FileName))
+            Dim ImageFile As Image = Image.FromFile(OpenFile1.FileName)
+            bmp = New Bitmap(ImageFile)
+            ImageFile.Dispose()
             Dim gg As Graphics = PictureBox1.CreateGraphics
-            W0 = Image.FromFile(OpenFile1.FileName).Width
-            H0 = Image.FromFile(OpenFile1.FileName).Height
-            HScrollBar1.Enabled = True
+            gg.Dispose()
+            W0 = bmp.Width
+            H0 = bmp.Height
 
             If W0 > HScrollBar1.Maximum Then
                 MsgBox("圖檔太大，不想處理　" & vbLf & "→→→→囧←←←←　", MsgBoxStyle.Exclamation)
                 Exit Sub
             End If
+            HScrollBar1.Enabled = True
             ' Small images are padded to at least 240 on each side, with the black fill below, so
             ' the crop rectangles can fit inside the canvas.
             If W0 < 240 Then W0 = 240
@@ -127,6 +134,7 @@ Public Class Form3
             Dim gg0 As Graphics = Graphics.FromImage(BMP0)
             gg0.Clear(Color.FromArgb(255, 0, 0, 0))
             gg0.DrawImage(bmp, 0, 0)
+            gg0.Dispose()
             PictureBox1.Image = BMP0
             RateP = BMP0.Width / BMP0.Height
 
@@ -192,6 +200,7 @@ Public Class Form3
         ' the rectangles are measured. Clone throws if a rectangle reaches outside it.
         Dim BMP0 As New Bitmap(PictureBox1.Image)
         G = Form1.PictureBox1.CreateGraphics
+        G.Dispose()
         Dim bmp00 As New Bitmap(256, 256)
         G = Graphics.FromImage(bmp00)
         G.Clear(Color.FromArgb(255, 0, 0, 0))
@@ -201,6 +210,7 @@ Public Class Form3
         Dim G1 As Graphics
         Dim BMPM As Bitmap = BMP0.Clone(rectM, Imaging.PixelFormat.Format32bppArgb)
         G1 = Form1.PictureBox2.CreateGraphics
+        G1.Dispose()
         Dim bmp11 As New Bitmap(128, 128)
         G1 = Graphics.FromImage(bmp11)
         G1.Clear(Color.FromArgb(255, 0, 0, 0))
@@ -211,6 +221,7 @@ Public Class Form3
         ' The small crop is scaled to 60x60 and drawn on a 64x64 black canvas.
         Dim BMPS As New Bitmap(BMP0.Clone(rectS, Imaging.PixelFormat.Format32bppArgb), 60, 60)
         G2 = Form1.PictureBox3.CreateGraphics
+        G2.Dispose()
         Dim bmp12 As New Bitmap(64, 64)
         G2 = Graphics.FromImage(bmp12)
         G2.Clear(Color.FromArgb(255, 0, 0, 0))

@@ -77,6 +77,9 @@ Public Class Form3Tests
         form3.HScrollBar1.Value = 320
         Raise(form3.HScrollBar1, "OnScroll", New ScrollEventArgs(ScrollEventType.ThumbPosition, 400, 320))
         Assert.Equal(New Size(320, 240), form3.PictureBox1.Image.Size)
+        Dim scaled As Image = form3.PictureBox1.Image
+        Raise(form3.HScrollBar1, "OnScroll", New ScrollEventArgs(ScrollEventType.ThumbTrack, 320, 320))
+        Assert.Throws(Of ArgumentException)(Function() scaled.Width) 'the replaced picture is freed
         form3.重讀ToolStripButton.PerformClick()
         Assert.Equal(New Size(400, 300), form3.PictureBox1.Image.Size)
         Assert.StartsWith("變更後 / 原始圖寬：400 / 400", form3.PicSize.Text)
@@ -111,6 +114,7 @@ Public Class Form3Tests
         Assert.Equal(2, dialogs.Count)
         Assert.Null(form3.PictureBox1.Image)
         Assert.False(form3.儲存SToolStripButton.Enabled)
+        Assert.False(form3.HScrollBar1.Enabled)
         form3.Close()
     End Sub
 
