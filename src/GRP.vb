@@ -10,7 +10,7 @@ Public Class GRP
     '將遊戲目錄下的Config.ini中的資料提取出來
     Public Declare Function GetPrivateProfileString Lib "kernel32" Alias "GetPrivateProfileStringA" (ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpDefault As String, ByVal lpReturnedString As System.Text.StringBuilder, ByVal nSize As UInt32, ByVal lpFileName As String) As UInt32
     '將值紀錄在遊戲目錄下的Config.ini中
-    Public Declare Function WritePrivateProfileString Lib "kernel32" Alias "WritePrivateProfileStringA" (ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpReturnedString As System.Text.StringBuilder, ByVal lpFileName As String) As UInt32
+    Public Declare Function WritePrivateProfileString Lib "kernel32" Alias "WritePrivateProfileStringA" (ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpString As System.Text.StringBuilder, ByVal lpFileName As String) As UInt32
 
     ''' <summary>
     ''' Reads a key from the GameInfo section of Config.ini beside the executable. A missing key or
@@ -19,11 +19,9 @@ Public Class GRP
     ''' </summary>
     Function 讀取設定(ByVal 項目 As String) As String
         Dim S As String = "GameInfo" 'plpApplicationName区域名
-        Dim k As String = 項目 'plpKeyName
-        Dim t As UInt32
         Dim Res As System.Text.StringBuilder = New System.Text.StringBuilder(512)
-        Dim ResS As UInt32 = Convert.ToUInt32(512)
-        t = GetPrivateProfileString(S, k, "", Res, ResS, 設定檔路徑)
+        Dim ResS As UInt32 = 512
+        GetPrivateProfileString(S, 項目, "", Res, ResS, 設定檔路徑)
         Return Res.ToString()
     End Function
 
@@ -31,13 +29,10 @@ Public Class GRP
     ''' Writes the value under GameInfo in the same file through the ANSI call.
     ''' </summary>
     Sub 寫入設定(ByVal 項目 As String, ByVal 寫入值 As String)
-        Dim SThis As String = "GameInfo"
-        Dim k As String = 項目
-        Dim IPACD As UInt32
+        Dim S As String = "GameInfo"
         Dim Res As System.Text.StringBuilder = New System.Text.StringBuilder(512)
-        Dim ResS As UInt32 = Convert.ToUInt32(512)
-        Res = Res.Append(寫入值)
-        IPACD = WritePrivateProfileString(SThis, k, Res, 設定檔路徑)
+        Res.Append(寫入值)
+        WritePrivateProfileString(S, 項目, Res, 設定檔路徑)
     End Sub
     ''**********************GRPL Part******************************************************
     Dim GPL, GPM, GPS As String
@@ -87,8 +82,6 @@ Public Class GRP
     Sub Get_ExBMPL(ByVal CG As Integer) 'L頭像
         GNowL = 讀取設定("MyDocPath") & "\Koei\Nobunaga13 Tc\GRP\EDIT_KAO_L.n13"
         If File.Exists(GNowL) = True Then
-            Dim attribute As FileAttribute
-            attribute = File.GetAttributes(GNowL)
             ' This replaces all attributes with Archive alone, so a read-only or hidden flag on
             ' the user's file is cleared and not restored.
             File.SetAttributes(GNowL, FileAttributes.Archive)
@@ -157,8 +150,6 @@ Public Class GRP
     Sub Get_ExBMPM(ByVal CG As Integer) 'M頭像
         GNowM = 讀取設定("MyDocPath") & "\Koei\Nobunaga13 Tc\GRP\EDIT_KAO_M.n13"
         If File.Exists(GNowM) = True Then
-            Dim attribute As FileAttribute
-            attribute = File.GetAttributes(GNowM)
             File.SetAttributes(GNowM, FileAttributes.Archive)
             Dim CGFileSize As Integer = 64 * 1024 '定義CG檔案大小
             Dim CGBytes(CGFileSize - 1) As Byte   '定義記憶體暫存檔
@@ -224,8 +215,6 @@ Public Class GRP
     Sub Get_ExBMPS(ByVal CG As Integer) 'S頭像
         GNowS = 讀取設定("MyDocPath") & "\Koei\Nobunaga13 Tc\GRP\EDIT_KAO_S.n13"
         If File.Exists(GNowS) = True Then
-            Dim attribute As FileAttribute
-            attribute = File.GetAttributes(GNowS)
             File.SetAttributes(GNowS, FileAttributes.Archive)
             Dim CGFileSize As Integer = 16 * 1024 '定義CG檔案大小
             Dim CGBytes(CGFileSize - 1) As Byte   '定義記憶體暫存檔
