@@ -116,8 +116,6 @@ Public Class Form3
             Dim ImageFile As Image = Image.FromFile(OpenFile1.FileName)
             bmp = New Bitmap(ImageFile)
             ImageFile.Dispose()
-            Dim gg As Graphics = PictureBox1.CreateGraphics
-            gg.Dispose()
             W0 = bmp.Width
             H0 = bmp.Height
 
@@ -196,21 +194,17 @@ Public Class Form3
         End If
 
         Dim G As Graphics
-        ' This local copy hides the BMP0 field. Crops come from the scaled image on screen, where
-        ' the rectangles are measured. Clone throws if a rectangle reaches outside it.
-        Dim BMP0 As New Bitmap(PictureBox1.Image)
-        G = Form1.PictureBox1.CreateGraphics
-        G.Dispose()
+        ' Crops come from a copy of the scaled image on screen, where the rectangles are measured.
+        ' Clone throws if a rectangle reaches outside it.
+        Dim BmpShown As New Bitmap(PictureBox1.Image)
         Dim bmp00 As New Bitmap(256, 256)
         G = Graphics.FromImage(bmp00)
         G.Clear(Color.FromArgb(255, 0, 0, 0))
-        G.DrawImage(BMP0.Clone(rectL, Imaging.PixelFormat.Format32bppArgb), 0, 0)
+        G.DrawImage(BmpShown.Clone(rectL, Imaging.PixelFormat.Format32bppArgb), 0, 0)
         Form1.PictureBox1.Image = bmp00
 
         Dim G1 As Graphics
-        Dim BMPM As Bitmap = BMP0.Clone(rectM, Imaging.PixelFormat.Format32bppArgb)
-        G1 = Form1.PictureBox2.CreateGraphics
-        G1.Dispose()
+        Dim BMPM As Bitmap = BmpShown.Clone(rectM, Imaging.PixelFormat.Format32bppArgb)
         Dim bmp11 As New Bitmap(128, 128)
         G1 = Graphics.FromImage(bmp11)
         G1.Clear(Color.FromArgb(255, 0, 0, 0))
@@ -219,9 +213,7 @@ Public Class Form3
 
         Dim G2 As Graphics
         ' The small crop is scaled to 60x60 and drawn on a 64x64 black canvas.
-        Dim BMPS As New Bitmap(BMP0.Clone(rectS, Imaging.PixelFormat.Format32bppArgb), 60, 60)
-        G2 = Form1.PictureBox3.CreateGraphics
-        G2.Dispose()
+        Dim BMPS As New Bitmap(BmpShown.Clone(rectS, Imaging.PixelFormat.Format32bppArgb), 60, 60)
         Dim bmp12 As New Bitmap(64, 64)
         G2 = Graphics.FromImage(bmp12)
         G2.Clear(Color.FromArgb(255, 0, 0, 0))
